@@ -299,6 +299,7 @@ Partial Class Form1
         'RadioButton2
         '
         Me.RadioButton2.AutoSize = True
+        Me.RadioButton2.DataBindings.Add(New System.Windows.Forms.Binding("Checked", My.MySettings.Default, "omail", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.RadioButton2.Checked = My.MySettings.Default.omail
         Me.RadioButton2.Location = New System.Drawing.Point(203, 19)
         Me.RadioButton2.Name = "RadioButton2"
@@ -311,6 +312,7 @@ Partial Class Form1
         'RadioButton1
         '
         Me.RadioButton1.AutoSize = True
+        Me.RadioButton1.DataBindings.Add(New System.Windows.Forms.Binding("Checked", My.MySettings.Default, "gmail", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.RadioButton1.Checked = My.MySettings.Default.gmail
         Me.RadioButton1.Location = New System.Drawing.Point(135, 19)
         Me.RadioButton1.Name = "RadioButton1"
