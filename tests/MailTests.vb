@@ -1,0 +1,83 @@
+Imports MailCalendar_G
+Imports Xunit
+
+Public Class MailTests
+
+    <Fact>
+    Public Sub Job3_ConnectionTestReportsTheCountOrTheFailure()
+        ClearBox(OtherBox)
+        PutMail(OtherBox, "a@example.com", "one", "1")
+        PutMail(OtherBox, "b@example.com", "two", "2")
+        ClearBox(GmailBox)
+        PutMail(GmailBox, "c@example.com", "three", "3")
+        Dim form As Form1 = OpenForm(New List(Of String))
+        Try
+            UseOther(form, "1110", False)
+            Assert.Equal({"メール受信は成功しました。メールは2件あります。"}, Answering(AddressOf form.setsuzoku_Button.PerformClick))
+            UseOther(form, "1995", True)
+            Assert.Equal({"メール受信は成功しました。メールは2件あります。"}, Answering(AddressOf form.setsuzoku_Button.PerformClick))
+            UseOther(form, "1110", False, "wrong")
+            Assert.Equal({"メール受信は失敗しました。設定が間違っているかも知れません。"}, Answering(AddressOf form.setsuzoku_Button.PerformClick))
+            UseGmail(form)
+            Assert.Equal({"メール接続は成功しました。メールは1件あります。"}, Answering(AddressOf form.setsuzoku_Button.PerformClick))
+        Finally
+            form.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job5_RunWithAnotherServerListsEveryMailInOrder()
+        ClearBox(OtherBox)
+        PutMail(OtherBox, "a@example.com", "first", "body one")
+        PutMail(OtherBox, "b@example.com", "会議の予定", "本文です", "iso-2022-jp")
+        PutMail(OtherBox, "c@example.com", "third", "body three")
+        Dim statuses As New List(Of String)
+        Dim form As Form1 = OpenForm(statuses)
+        Try
+            UseOther(form, "1995", True)
+            form.server_CheckBox.Checked = False
+            Assert.Empty(Answering(AddressOf form.Button1.PerformClick))
+            Assert.Equal({"first", "会議の予定", "third"}, form.ListBox1.Items.Cast(Of String)())
+            Assert.Equal({"a@example.com", "b@example.com", "c@example.com"}, form.ListBox2.Items.Cast(Of String)())
+            Assert.Equal({"body one", "本文です", "body three"}, form.ListBox3.Items.Cast(Of String)().Select(Function(b) b.TrimEnd()))
+            Assert.Contains("3件のメールを受信完了", statuses)
+        Finally
+            form.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job5_AnEmptyPortOrAWrongPasswordIsReported()
+        Dim form As Form1 = OpenForm(New List(Of String))
+        Try
+            UseOther(form, "", False)
+            Assert.Equal({"設定が間違っているかもしれません。"}, Answering(AddressOf form.Button1.PerformClick))
+            Assert.True(form.Button1.Enabled)
+            UseOther(form, "1110", False, "wrong")
+            Assert.Equal({"設定が間違っているかもしれません。"}, Answering(AddressOf form.Button1.PerformClick))
+            Assert.True(form.Button1.Enabled)
+        Finally
+            form.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job7_DeleteFromTheServerEmptiesTheMailbox()
+        ClearBox(OtherBox)
+        PutMail(OtherBox, "a@example.com", "one", "1")
+        PutMail(OtherBox, "b@example.com", "two", "2")
+        Dim statuses As New List(Of String)
+        Dim form As Form1 = OpenForm(statuses)
+        Try
+            UseOther(form, "1110", False)
+            form.server_CheckBox.Checked = True
+            form.gcm_TextBox.Text = NewCalendar()
+            form.gcp_TextBox.Text = "calendar-pass"
+            Assert.Empty(Answering(AddressOf form.Button1.PerformClick))
+            Assert.Contains("2件の削除完了", statuses)
+            Assert.Equal({"メール受信は成功しました。メールは0件あります。"}, Answering(AddressOf form.setsuzoku_Button.PerformClick))
+        Finally
+            form.Dispose()
+        End Try
+    End Sub
+End Class
