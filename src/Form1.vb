@@ -587,6 +587,11 @@ Public Class Form1
     ''' </summary>
     Private Sub gcalender()
 
+        ' A run stopped by Button2 registers nothing.
+        If sstop = 1 Then
+            Exit Sub
+        End If
+
         Dim ftxt1 As Integer
         Dim ftxt4 As Integer
 

@@ -80,4 +80,28 @@ Public Class MailTests
             form.Dispose()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub Job14_AFailedDeleteIsReported()
+        ClearBox(OtherBox)
+        PutMail(OtherBox, "a@example.com", "one", "1")
+        Dim form As Form1 = OpenForm(New List(Of String))
+        Try
+            UseOther(form, "1110", False)
+            form.server_CheckBox.Checked = True
+            form.gcm_TextBox.Text = NewCalendar()
+            form.gcp_TextBox.Text = "calendar-pass"
+            ' The mail goes from the server between the fetch and the delete.
+            AddHandler form.jyushin_Label.TextChanged,
+                Sub()
+                    If form.jyushin_Label.Text = "1件のメールを受信完了" Then ClearBox(OtherBox)
+                End Sub
+            Assert.Empty(Answering(AddressOf form.Button1.PerformClick))
+            Assert.Equal("メール削除中にエラーが発生しました", form.jyushin_Label.Text)
+            Assert.True(form.Button1.Enabled)
+            Assert.False(form.Timer3.Enabled)
+        Finally
+            form.Dispose()
+        End Try
+    End Sub
 End Class

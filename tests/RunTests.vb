@@ -1,0 +1,90 @@
+Imports System.Windows.Forms
+Imports MailCalendar_G
+Imports Xunit
+
+Public Class RunTests
+
+    <Fact>
+    Public Sub Job8_StopDuringARunEndsItAndEnablesStart()
+        ClearBox(GmailBox)
+        For Each subject In {"one", "two", "three"}
+            PutMail(GmailBox, "a@example.com", subject, subject)
+        Next
+        Dim calendar As String = NewCalendar()
+        Dim form As Form1 = OpenForm(New List(Of String))
+        Try
+            UseGmail(form)
+            form.mojiken_CheckBox.Checked = False
+            form.gcm_TextBox.Text = calendar
+            form.gcp_TextBox.Text = "calendar-pass"
+            Using stopper As New Timer()
+                stopper.Interval = 100
+                AddHandler stopper.Tick,
+                    Sub()
+                        If form.ListBox1.Items.Count = 1 Then
+                            stopper.Stop()
+                            form.Button2.PerformClick()
+                        End If
+                    End Sub
+                stopper.Start()
+                Assert.Empty(Answering(AddressOf form.Button1.PerformClick))
+            End Using
+            Assert.Equal({"one"}, form.ListBox1.Items.Cast(Of String)())
+            Assert.True(form.Button1.Enabled)
+            Assert.False(form.Timer1.Enabled Or form.Timer2.Enabled Or form.Timer3.Enabled)
+            Assert.Empty(CalendarEntries(calendar))
+        Finally
+            form.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job9_TheRunRepeatsAfterTheChosenNumberOfMinutes()
+        ClearBox(GmailBox)
+        Dim form As Form1 = OpenForm(New List(Of String))
+        Try
+            UseGmail(form)
+            form.mojiken_CheckBox.Checked = False
+            form.NumericUpDown1.Value = 6
+            Assert.Empty(Answering(AddressOf form.Button1.PerformClick))
+            Assert.Empty(form.ListBox1.Items)
+            Assert.True(form.Timer3.Enabled)
+            Assert.Equal(60000, form.Timer3.Interval)
+
+            PutMail(GmailBox, "a@example.com", "arrived since", "new")
+            For tick = 1 To 5
+                RaiseTick(form, "Timer3_Tick")
+            Next
+            Assert.Empty(form.ListBox1.Items)
+            Assert.Empty(Answering(Sub() RaiseTick(form, "Timer3_Tick")))
+            Assert.Equal({"arrived since"}, form.ListBox1.Items.Cast(Of String)())
+        Finally
+            form.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Job10_TheTrayHidesTheWindowAndItsDoubleClickBringsItBack()
+        ClearBox(GmailBox)
+        Dim form As Form1 = OpenForm(New List(Of String))
+        Try
+            UseGmail(form)
+            form.task_CheckBox.Checked = True
+            Assert.Empty(Answering(AddressOf form.Button1.PerformClick))
+            ' Xvfb has no window manager to minimize to, so only the taskbar entry is read back.
+            Assert.False(form.ShowInTaskbar)
+
+            GetType(NotifyIcon).GetMethod("OnMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                Invoke(form.NotifyIcon1, {New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0)})
+            Assert.True(form.ShowInTaskbar)
+
+            ' An error path brings the window back too.
+            UseGmail(form, "wrong")
+            form.Button2.PerformClick()
+            Assert.Equal({"設定が間違っているかもしれません。"}, Answering(AddressOf form.Button1.PerformClick))
+            Assert.True(form.ShowInTaskbar)
+        Finally
+            form.Dispose()
+        End Try
+    End Sub
+End Class
