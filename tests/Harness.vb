@@ -107,14 +107,14 @@ Module Harness
 
     ''' <summary>Raises the calendar timer's ticks until it stops, instead of waiting 64 s each.</summary>
     Public Sub RunCalendar(ByVal form As Form1, ByVal timer As Timer, ByVal handler As String)
-        Dim tick As MethodInfo = GetType(Form1).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance)
         Dim ticks As Integer = 0
         While timer.Enabled AndAlso ticks < 20
-            tick.Invoke(form, {timer, EventArgs.Empty})
+            RaiseTick(form, handler)
             ticks += 1
         End While
     End Sub
 
+    ''' <summary>Runs one of Form1's timer handlers, as its timer's tick does.</summary>
     Public Sub RaiseTick(ByVal form As Form1, ByVal handler As String)
         GetType(Form1).GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, {Nothing, EventArgs.Empty})
     End Sub
