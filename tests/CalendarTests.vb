@@ -10,8 +10,7 @@ Public Class CalendarTests
         PutMail(GmailBox, "b@example.com", "No time here", "plain")
         Dim calendar As String = NewCalendar()
         Dim statuses As New List(Of String)
-        Dim form As Form1 = OpenForm(statuses)
-        Try
+        Using form As Form1 = OpenForm(statuses)
             UseGmail(form)
             form.mojiken_CheckBox.Checked = False
             form.gcm_TextBox.Text = calendar
@@ -38,9 +37,7 @@ Public Class CalendarTests
             Assert.Empty(Answering(AddressOf form.Button1.PerformClick))
             Assert.Contains("0件のメールを受信完了", statuses)
             Assert.Equal(2, CalendarEntries(calendar).Count)
-        Finally
-            form.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
@@ -51,8 +48,7 @@ Public Class CalendarTests
         PutMail(OtherBox, "c@example.com", "09:00 会議 B", "third")
         Dim calendar As String = NewCalendar()
         Dim statuses As New List(Of String)
-        Dim form As Form1 = OpenForm(statuses)
-        Try
+        Using form As Form1 = OpenForm(statuses)
             UseOther(form, "1110", False)
             form.server_CheckBox.Checked = False
             form.mojiken_CheckBox.Checked = True
@@ -74,9 +70,7 @@ Public Class CalendarTests
             Assert.Contains("カレンダーに登録するメールはありませんでした。", statuses)
             Assert.False(form.Timer2.Enabled)
             Assert.Equal(2, CalendarEntries(calendar).Count)
-        Finally
-            form.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
@@ -84,8 +78,7 @@ Public Class CalendarTests
         ClearBox(OtherBox)
         PutMail(OtherBox, "a@example.com", "one", "1")
         Dim statuses As New List(Of String)
-        Dim form As Form1 = OpenForm(statuses)
-        Try
+        Using form As Form1 = OpenForm(statuses)
             UseOther(form, "1110", False)
             form.server_CheckBox.Checked = False
             form.mojiken_CheckBox.Checked = False
@@ -96,8 +89,6 @@ Public Class CalendarTests
             Assert.Equal("カレンダー登録中にエラーが発生しました", form.jyushin_Label.Text)
             Assert.False(form.Timer1.Enabled Or form.Timer3.Enabled)
             Assert.True(form.Button1.Enabled)
-        Finally
-            form.Dispose()
-        End Try
+        End Using
     End Sub
 End Class

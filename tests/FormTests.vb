@@ -27,23 +27,19 @@ Public Class FormTests
 
     <Fact>
     Public Sub Job2_GmailDisablesTheServerFieldsAndOtherEnablesThem()
-        Dim form As Form1 = OpenForm(New List(Of String))
-        Try
+        Using form As Form1 = OpenForm(New List(Of String))
             Dim fields As Control() = {form.server_TextBox, form.port_TextBox, form.ssl_CheckBox, form.server_CheckBox}
             form.RadioButton2.Checked = True
             Assert.All(fields, Sub(c) Assert.True(c.Enabled, c.Name))
             form.RadioButton1.Checked = True
             Assert.All(fields, Sub(c) Assert.False(c.Enabled, c.Name))
-        Finally
-            form.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub Job12_VersionInfoShowsTheAboutBoxAndOkClosesIt()
-        Dim form As Form1 = OpenForm(New List(Of String))
         Dim shown As New List(Of String)
-        Try
+        Using form As Form1 = OpenForm(New List(Of String))
             Using closer As New Timer()
                 closer.Interval = 200
                 AddHandler closer.Tick,
@@ -59,9 +55,7 @@ Public Class FormTests
             End Using
             Assert.Equal({"MailCalendar G", "バージョン 1.0.0.0"}, shown)
             Assert.Empty(Application.OpenForms.OfType(Of AboutBox1)())
-        Finally
-            form.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
@@ -71,22 +65,18 @@ Public Class FormTests
         settings.omail = False
         settings.Save()
         Dim user As String = "kept-" & Guid.NewGuid().ToString("N")
-        Dim form As Form1 = OpenForm(New List(Of String))
-        Try
+        Using form As Form1 = OpenForm(New List(Of String))
             form.RadioButton2.Checked = True
             form.gmu_TextBox.Text = user
             form.server_TextBox.Text = "kept.example.com"
             form.port_TextBox.Text = "1110"
             form.gcm_TextBox.Text = "kept-calendar@example.com"
             form.kensakumuji_TextBox.Text = "会議"
-        Finally
-            form.Dispose()
-        End Try
+        End Using
         settings.Save()
         settings.Reload()
 
-        form = OpenForm(New List(Of String))
-        Try
+        Using form As Form1 = OpenForm(New List(Of String))
             Assert.True(form.RadioButton2.Checked)
             Assert.False(form.RadioButton1.Checked)
             Assert.Equal(user, form.gmu_TextBox.Text)
@@ -94,8 +84,6 @@ Public Class FormTests
             Assert.Equal("1110", form.port_TextBox.Text)
             Assert.Equal("kept-calendar@example.com", form.gcm_TextBox.Text)
             Assert.Equal("会議", form.kensakumuji_TextBox.Text)
-        Finally
-            form.Dispose()
-        End Try
+        End Using
     End Sub
 End Class

@@ -10,8 +10,7 @@ Public Class MailTests
         PutMail(OtherBox, "b@example.com", "two", "2")
         ClearBox(GmailBox)
         PutMail(GmailBox, "c@example.com", "three", "3")
-        Dim form As Form1 = OpenForm(New List(Of String))
-        Try
+        Using form As Form1 = OpenForm(New List(Of String))
             UseOther(form, "1110", False)
             Assert.Equal({"メール受信は成功しました。メールは2件あります。"}, Answering(AddressOf form.setsuzoku_Button.PerformClick))
             UseOther(form, "1995", True)
@@ -20,9 +19,7 @@ Public Class MailTests
             Assert.Equal({"メール受信は失敗しました。設定が間違っているかも知れません。"}, Answering(AddressOf form.setsuzoku_Button.PerformClick))
             UseGmail(form)
             Assert.Equal({"メール接続は成功しました。メールは1件あります。"}, Answering(AddressOf form.setsuzoku_Button.PerformClick))
-        Finally
-            form.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
@@ -32,8 +29,7 @@ Public Class MailTests
         PutMail(OtherBox, "b@example.com", "会議の予定", "本文です", "iso-2022-jp")
         PutMail(OtherBox, "c@example.com", "third", "body three")
         Dim statuses As New List(Of String)
-        Dim form As Form1 = OpenForm(statuses)
-        Try
+        Using form As Form1 = OpenForm(statuses)
             UseOther(form, "1995", True)
             form.server_CheckBox.Checked = False
             Assert.Empty(Answering(AddressOf form.Button1.PerformClick))
@@ -41,24 +37,19 @@ Public Class MailTests
             Assert.Equal({"a@example.com", "b@example.com", "c@example.com"}, form.ListBox2.Items.Cast(Of String)())
             Assert.Equal({"body one", "本文です", "body three"}, form.ListBox3.Items.Cast(Of String)().Select(Function(b) b.TrimEnd()))
             Assert.Contains("3件のメールを受信完了", statuses)
-        Finally
-            form.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub Job5_AnEmptyPortOrAWrongPasswordIsReported()
-        Dim form As Form1 = OpenForm(New List(Of String))
-        Try
+        Using form As Form1 = OpenForm(New List(Of String))
             UseOther(form, "", False)
             Assert.Equal({"設定が間違っているかもしれません。"}, Answering(AddressOf form.Button1.PerformClick))
             Assert.True(form.Button1.Enabled)
             UseOther(form, "1110", False, "wrong")
             Assert.Equal({"設定が間違っているかもしれません。"}, Answering(AddressOf form.Button1.PerformClick))
             Assert.True(form.Button1.Enabled)
-        Finally
-            form.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
@@ -67,8 +58,7 @@ Public Class MailTests
         PutMail(OtherBox, "a@example.com", "one", "1")
         PutMail(OtherBox, "b@example.com", "two", "2")
         Dim statuses As New List(Of String)
-        Dim form As Form1 = OpenForm(statuses)
-        Try
+        Using form As Form1 = OpenForm(statuses)
             UseOther(form, "1110", False)
             form.server_CheckBox.Checked = True
             form.gcm_TextBox.Text = NewCalendar()
@@ -76,17 +66,14 @@ Public Class MailTests
             Assert.Empty(Answering(AddressOf form.Button1.PerformClick))
             Assert.Contains("2件の削除完了", statuses)
             Assert.Equal({"メール受信は成功しました。メールは0件あります。"}, Answering(AddressOf form.setsuzoku_Button.PerformClick))
-        Finally
-            form.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub Job14_AFailedDeleteIsReported()
         ClearBox(OtherBox)
         PutMail(OtherBox, "a@example.com", "one", "1")
-        Dim form As Form1 = OpenForm(New List(Of String))
-        Try
+        Using form As Form1 = OpenForm(New List(Of String))
             UseOther(form, "1110", False)
             form.server_CheckBox.Checked = True
             form.gcm_TextBox.Text = NewCalendar()
@@ -100,8 +87,6 @@ Public Class MailTests
             Assert.Equal("メール削除中にエラーが発生しました", form.jyushin_Label.Text)
             Assert.True(form.Button1.Enabled)
             Assert.False(form.Timer3.Enabled)
-        Finally
-            form.Dispose()
-        End Try
+        End Using
     End Sub
 End Class

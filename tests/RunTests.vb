@@ -11,8 +11,7 @@ Public Class RunTests
             PutMail(GmailBox, "a@example.com", subject, subject)
         Next
         Dim calendar As String = NewCalendar()
-        Dim form As Form1 = OpenForm(New List(Of String))
-        Try
+        Using form As Form1 = OpenForm(New List(Of String))
             UseGmail(form)
             form.mojiken_CheckBox.Checked = False
             form.gcm_TextBox.Text = calendar
@@ -33,16 +32,13 @@ Public Class RunTests
             Assert.True(form.Button1.Enabled)
             Assert.False(form.Timer1.Enabled Or form.Timer2.Enabled Or form.Timer3.Enabled)
             Assert.Empty(CalendarEntries(calendar))
-        Finally
-            form.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub Job9_TheRunRepeatsAfterTheChosenNumberOfMinutes()
         ClearBox(GmailBox)
-        Dim form As Form1 = OpenForm(New List(Of String))
-        Try
+        Using form As Form1 = OpenForm(New List(Of String))
             UseGmail(form)
             form.mojiken_CheckBox.Checked = False
             form.NumericUpDown1.Value = 6
@@ -58,16 +54,13 @@ Public Class RunTests
             Assert.Empty(form.ListBox1.Items)
             Assert.Empty(Answering(Sub() RaiseTick(form, "Timer3_Tick")))
             Assert.Equal({"arrived since"}, form.ListBox1.Items.Cast(Of String)())
-        Finally
-            form.Dispose()
-        End Try
+        End Using
     End Sub
 
     <Fact>
     Public Sub Job10_TheTrayHidesTheWindowAndItsDoubleClickBringsItBack()
         ClearBox(GmailBox)
-        Dim form As Form1 = OpenForm(New List(Of String))
-        Try
+        Using form As Form1 = OpenForm(New List(Of String))
             UseGmail(form)
             form.task_CheckBox.Checked = True
             Assert.Empty(Answering(AddressOf form.Button1.PerformClick))
@@ -83,8 +76,6 @@ Public Class RunTests
             form.Button2.PerformClick()
             Assert.Equal({"設定が間違っているかもしれません。"}, Answering(AddressOf form.Button1.PerformClick))
             Assert.True(form.ShowInTaskbar)
-        Finally
-            form.Dispose()
-        End Try
+        End Using
     End Sub
 End Class
