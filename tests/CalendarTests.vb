@@ -13,8 +13,7 @@ Public Class CalendarTests
         Using form As Form1 = OpenForm(statuses)
             UseGmail(form)
             form.mojiken_CheckBox.Checked = False
-            form.gcm_TextBox.Text = calendar
-            form.gcp_TextBox.Text = "calendar-pass"
+            UseCalendar(form, calendar)
             Dim before As DateTime = DateTime.Now.AddSeconds(-1)
             Assert.Empty(Answering(AddressOf form.Button1.PerformClick))
             Assert.Contains("2件のメールを受信完了", statuses)
@@ -53,8 +52,7 @@ Public Class CalendarTests
             form.server_CheckBox.Checked = False
             form.mojiken_CheckBox.Checked = True
             form.kensakumuji_TextBox.Text = "会議"
-            form.gcm_TextBox.Text = calendar
-            form.gcp_TextBox.Text = "calendar-pass"
+            UseCalendar(form, calendar)
             Assert.Empty(Answering(AddressOf form.Button1.PerformClick))
             Assert.Equal({"会議 A", "09:00 会議 B"}, form.ListBox4.Items.Cast(Of String)())
             RunCalendar(form, form.Timer2, "Timer2_Tick")
@@ -82,8 +80,7 @@ Public Class CalendarTests
             UseOther(form, "1110", False)
             form.server_CheckBox.Checked = False
             form.mojiken_CheckBox.Checked = False
-            form.gcm_TextBox.Text = ""
-            form.gcp_TextBox.Text = "calendar-pass"
+            UseCalendar(form, "")
             Assert.Empty(Answering(AddressOf form.Button1.PerformClick))
             RunCalendar(form, form.Timer1, "Timer1_Tick")
             Assert.Equal("カレンダー登録中にエラーが発生しました", form.jyushin_Label.Text)

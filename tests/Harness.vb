@@ -81,6 +81,11 @@ Module Harness
         form.ssl_CheckBox.Checked = ssl
     End Sub
 
+    Public Sub UseCalendar(ByVal form As Form1, ByVal address As String)
+        form.gcm_TextBox.Text = address
+        form.gcp_TextBox.Text = "calendar-pass"
+    End Sub
+
     ''' <summary>
     ''' Runs action; every message box it opens is closed at once, and the texts are returned.
     ''' </summary>

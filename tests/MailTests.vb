@@ -61,8 +61,7 @@ Public Class MailTests
         Using form As Form1 = OpenForm(statuses)
             UseOther(form, "1110", False)
             form.server_CheckBox.Checked = True
-            form.gcm_TextBox.Text = NewCalendar()
-            form.gcp_TextBox.Text = "calendar-pass"
+            UseCalendar(form, NewCalendar())
             Assert.Empty(Answering(AddressOf form.Button1.PerformClick))
             Assert.Contains("2件の削除完了", statuses)
             Assert.Equal({"メール受信は成功しました。メールは0件あります。"}, Answering(AddressOf form.setsuzoku_Button.PerformClick))
@@ -76,8 +75,7 @@ Public Class MailTests
         Using form As Form1 = OpenForm(New List(Of String))
             UseOther(form, "1110", False)
             form.server_CheckBox.Checked = True
-            form.gcm_TextBox.Text = NewCalendar()
-            form.gcp_TextBox.Text = "calendar-pass"
+            UseCalendar(form, NewCalendar())
             ' The mail goes from the server between the fetch and the delete.
             AddHandler form.jyushin_Label.TextChanged,
                 Sub()

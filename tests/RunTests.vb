@@ -14,8 +14,7 @@ Public Class RunTests
         Using form As Form1 = OpenForm(New List(Of String))
             UseGmail(form)
             form.mojiken_CheckBox.Checked = False
-            form.gcm_TextBox.Text = calendar
-            form.gcp_TextBox.Text = "calendar-pass"
+            UseCalendar(form, calendar)
             Using stopper As New Timer()
                 stopper.Interval = 100
                 AddHandler stopper.Tick,
