@@ -733,11 +733,9 @@ Public Class Form1
                 m_all = 0
                 m_count = 0
 
-                ' With deletion on, fivec is left at 0 here; otherwise the next Timer3 run may
-                ' start.
-                If Me.server_CheckBox.Checked = True Then
-                    fivec = 0
-                Else
+                ' With deletion on, fivec is left as it is: mail_dele() sets it to 1 when it ends.
+                ' Otherwise the next Timer3 run may start.
+                If Me.server_CheckBox.Checked = False Then
                     fivec = 1
                 End If
 
@@ -845,9 +843,7 @@ Public Class Form1
                 m_all = 0
                 m_count = 0
 
-                If Me.server_CheckBox.Checked = True Then
-                    fivec = 0
-                Else
+                If Me.server_CheckBox.Checked = False Then
                     fivec = 1
                 End If
 

@@ -57,6 +57,30 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub Job9_TheRunRepeatsAfterARunThatDeletedTwoMails()
+        ClearBox(OtherBox)
+        PutMail(OtherBox, "a@example.com", "one", "1")
+        PutMail(OtherBox, "b@example.com", "two", "2")
+        Using form As Form1 = OpenForm(New List(Of String))
+            UseOther(form, "1110", False)
+            form.server_CheckBox.Checked = True
+            form.mojiken_CheckBox.Checked = False
+            UseCalendar(form, NewCalendar())
+            Assert.Empty(Answering(AddressOf form.Button1.PerformClick))
+            RunCalendar(form, form.Timer1, "Timer1_Tick")
+
+            PutMail(OtherBox, "c@example.com", "three", "3")
+            Assert.Empty(Answering(
+                Sub()
+                    For tick = 1 To CInt(form.NumericUpDown1.Value)
+                        RaiseTick(form, "Timer3_Tick")
+                    Next
+                End Sub))
+            Assert.Equal({"three"}, form.ListBox1.Items.Cast(Of String)())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Job10_TheTrayHidesTheWindowAndItsDoubleClickBringsItBack()
         ClearBox(GmailBox)
         Using form As Form1 = OpenForm(New List(Of String))
