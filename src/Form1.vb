@@ -11,6 +11,8 @@ Public Class Form1
 
         Do
             NowTime = Microsoft.VisualBasic.DateAndTime.Timer
+            ' Timer counts seconds since midnight and starts again from 0 there.
+            If NowTime < StartTime Then NowTime = NowTime + 86400
             'OSへ処理を要求
             My.Application.DoEvents()
         Loop While (NowTime - StartTime) < WaitTime
@@ -269,6 +271,8 @@ Public Class Form1
 
         Catch ex As System.Exception
             fivec = 1
+            ' Ends the run in start(), so a failed fetch registers and deletes nothing.
+            sstop = 1
             Me.Timer3.Enabled = False
 
             MsgBox("設定が間違っているかもしれません。", , "メール受信NG")
@@ -587,10 +591,13 @@ Public Class Form1
     ''' </summary>
     Private Sub gcalender()
 
-        ' A run stopped by Button2 registers nothing.
+        ' A run stopped by Button2 or by a failed fetch registers nothing.
         If sstop = 1 Then
             Exit Sub
         End If
+
+        ' Each run posts from its first mail, also after a run that an error or Stop ended midway.
+        m_count = 0
 
         Dim ftxt1 As Integer
         Dim ftxt4 As Integer
@@ -644,7 +651,7 @@ Public Class Form1
     ''' <summary>
     ''' Posts one event per tick for item m_count: ListBox1 subject, ListBox3 body as content,
     ''' ListBox2 sender as location. m_count persists across ticks and returns to 0 after the last
-    ''' item.
+    ''' item; gcalender() also sets it to 0 for each run.
     ''' </summary>
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
 
@@ -733,11 +740,9 @@ Public Class Form1
                 m_all = 0
                 m_count = 0
 
-                ' With deletion on, fivec is left as it is: mail_dele() sets it to 1 when it ends.
-                ' Otherwise the next Timer3 run may start.
-                If Me.server_CheckBox.Checked = False Then
-                    fivec = 1
-                End If
+                ' The next Timer3 run may start. With deletion on, mail_dele() has ended by now, or
+                ' for a single mail has already sent its delete.
+                fivec = 1
 
             End If
 
@@ -843,9 +848,7 @@ Public Class Form1
                 m_all = 0
                 m_count = 0
 
-                If Me.server_CheckBox.Checked = False Then
-                    fivec = 1
-                End If
+                fivec = 1
 
             End If
 
@@ -906,7 +909,10 @@ Public Class Form1
 
             ' After the loop i is listg + 1, so i - 1 is the number of deletes sent.
             Me.jyushin_Label.Text = i - 1 & "件の削除完了"
-            fivec = 1
+            ' While a calendar timer still posts, its last tick sets fivec to 1 instead.
+            If Me.Timer1.Enabled = False And Me.Timer2.Enabled = False Then
+                fivec = 1
+            End If
 
             Wait(3)
 
@@ -942,11 +948,12 @@ Public Class Form1
 
     Private Sub Timer3_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer3.Tick
         ' Counts 60 s ticks. With NumericUpDown1 at its minimum of 5, start() runs every 5
-        ' minutes; if a run is still going, that call returns and counting starts over.
+        ' minutes; if a run is still going, that call returns and counting starts over. A setting
+        ' lowered below the count reached runs start() at the next tick.
         i1 = i1 + 1
         Me.Text = ""
 
-        If i1 = Me.NumericUpDown1.Value Then
+        If i1 >= Me.NumericUpDown1.Value Then
 
             i1 = 0
 

@@ -75,17 +75,27 @@ Public Class CalendarTests
     Public Sub Job14_AFailedCalendarSignInStopsTheTimers()
         ClearBox(OtherBox)
         PutMail(OtherBox, "a@example.com", "one", "1")
+        PutMail(OtherBox, "b@example.com", "two", "2")
+        Dim calendar As String = NewCalendar()
         Dim statuses As New List(Of String)
         Using form As Form1 = OpenForm(statuses)
             UseOther(form, "1110", False)
             form.server_CheckBox.Checked = False
             form.mojiken_CheckBox.Checked = False
-            UseCalendar(form, "")
+            UseCalendar(form, calendar)
             Assert.Empty(Answering(AddressOf form.Button1.PerformClick))
+            RaiseTick(form, "Timer1_Tick")
+            UseCalendar(form, "")
             RunCalendar(form, form.Timer1, "Timer1_Tick")
             Assert.Equal("カレンダー登録中にエラーが発生しました", form.jyushin_Label.Text)
             Assert.False(form.Timer1.Enabled Or form.Timer3.Enabled)
             Assert.True(form.Button1.Enabled)
+
+            ' The next run posts every mail again, from the first.
+            UseCalendar(form, calendar)
+            Assert.Empty(Answering(AddressOf form.Button1.PerformClick))
+            RunCalendar(form, form.Timer1, "Timer1_Tick")
+            Assert.Equal({"one", "one", "two"}, CalendarEntries(calendar).Select(Function(e) Field(e, "title")))
         End Using
     End Sub
 End Class

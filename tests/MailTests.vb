@@ -69,6 +69,28 @@ Public Class MailTests
     End Sub
 
     <Fact>
+    Public Sub Job7_AFetchThatFailsMidwayDeletesNothing()
+        ClearBox(OtherBox)
+        PutMail(OtherBox, "a@example.com", "one", "1")
+        PutMail(OtherBox, "b@example.com", "two", "2")
+        Using form As Form1 = OpenForm(New List(Of String))
+            UseOther(form, "1110", False)
+            form.server_CheckBox.Checked = True
+            UseCalendar(form, NewCalendar())
+            ' Another client takes the first mail once it is fetched, so RETR 2 finds no mail.
+            AddHandler form.jyushin_Label.TextChanged,
+                Sub()
+                    If form.jyushin_Label.Text = "1件目受信中" Then
+                        ClearBox(OtherBox)
+                        PutMail(OtherBox, "b@example.com", "two", "2")
+                    End If
+                End Sub
+            Assert.Equal({"設定が間違っているかもしれません。"}, Answering(AddressOf form.Button1.PerformClick))
+            Assert.Equal({"メール受信は成功しました。メールは1件あります。"}, Answering(AddressOf form.setsuzoku_Button.PerformClick))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Job14_AFailedDeleteIsReported()
         ClearBox(OtherBox)
         PutMail(OtherBox, "a@example.com", "one", "1")

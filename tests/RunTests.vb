@@ -53,6 +53,18 @@ Public Class RunTests
             Assert.Empty(form.ListBox1.Items)
             Assert.Empty(Answering(Sub() RaiseTick(form, "Timer3_Tick")))
             Assert.Equal({"arrived since"}, form.ListBox1.Items.Cast(Of String)())
+
+            ' A setting lowered below the minutes already counted runs at the next tick.
+            UseCalendar(form, NewCalendar())
+            RunCalendar(form, form.Timer1, "Timer1_Tick")
+            PutMail(GmailBox, "a@example.com", "later", "new")
+            form.NumericUpDown1.Value = 10
+            For tick = 1 To 7
+                RaiseTick(form, "Timer3_Tick")
+            Next
+            form.NumericUpDown1.Value = 5
+            Assert.Empty(Answering(Sub() RaiseTick(form, "Timer3_Tick")))
+            Assert.Equal({"later"}, form.ListBox1.Items.Cast(Of String)())
         End Using
     End Sub
 
@@ -67,6 +79,11 @@ Public Class RunTests
             form.mojiken_CheckBox.Checked = False
             UseCalendar(form, NewCalendar())
             Assert.Empty(Answering(AddressOf form.Button1.PerformClick))
+            ' The deletes are done, but "two" is not posted yet: the repeat waits for it.
+            For tick = 1 To CInt(form.NumericUpDown1.Value)
+                RaiseTick(form, "Timer3_Tick")
+            Next
+            Assert.Equal({"one", "two"}, form.ListBox1.Items.Cast(Of String)())
             RunCalendar(form, form.Timer1, "Timer1_Tick")
 
             PutMail(OtherBox, "c@example.com", "three", "3")
