@@ -4,7 +4,7 @@ Imports Xunit
 Public Class CalendarTests
 
     <Fact>
-    Public Sub Job4_RunWithGmailRegistersEachMailOnce()
+    Public Sub RunWithGmailRegistersEachMailOnce()
         ClearBox(GmailBox)
         PutMail(GmailBox, "a@example.com", "2026/12/21 10:30 Meeting", "agenda")
         PutMail(GmailBox, "b@example.com", "No time here", "plain")
@@ -40,7 +40,7 @@ Public Class CalendarTests
     End Sub
 
     <Fact>
-    Public Sub Job6_FilterRegistersOnlyMatchingSubjectsOrSaysNoneMatched()
+    Public Sub FilterRegistersOnlyMatchingSubjectsOrSaysNoneMatched()
         ClearBox(OtherBox)
         PutMail(OtherBox, "a@example.com", "会議 A", "first")
         PutMail(OtherBox, "b@example.com", "雑談", "second")
@@ -72,7 +72,7 @@ Public Class CalendarTests
     End Sub
 
     <Fact>
-    Public Sub Job14_AFailedCalendarSignInStopsTheTimers()
+    Public Sub AFailedCalendarSignInStopsTheTimers()
         ClearBox(OtherBox)
         PutMail(OtherBox, "a@example.com", "one", "1")
         PutMail(OtherBox, "b@example.com", "two", "2")

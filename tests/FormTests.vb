@@ -6,7 +6,7 @@ Imports Xunit
 Public Class FormTests
 
     <Fact>
-    Public Sub Job1_StartOpensTheMainWindowWithTheSavedSettingsAndTheTrayIcon()
+    Public Sub StartOpensTheMainWindowWithTheSavedSettingsAndTheTrayIcon()
         MailCalendar_G.My.MySettings.Default.mailu = "saved@example.com"
         Dim app = MailCalendar_G.My.MyProject.Application
         Dim inside As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
@@ -26,7 +26,7 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub Job2_GmailDisablesTheServerFieldsAndOtherEnablesThem()
+    Public Sub GmailDisablesTheServerFieldsAndOtherEnablesThem()
         Using form As Form1 = OpenForm(New List(Of String))
             Dim fields As Control() = {form.server_TextBox, form.port_TextBox, form.ssl_CheckBox, form.server_CheckBox}
             form.RadioButton2.Checked = True
@@ -37,7 +37,7 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub Job12_VersionInfoShowsTheAboutBoxAndOkClosesIt()
+    Public Sub VersionInfoShowsTheAboutBoxAndOkClosesIt()
         Dim shown As New List(Of String)
         Using form As Form1 = OpenForm(New List(Of String))
             Using closer As New Timer()
@@ -59,7 +59,7 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub Job13_TypedSettingsAndTheMailChoiceComeBackAfterSaving()
+    Public Sub TypedSettingsAndTheMailChoiceComeBackAfterSaving()
         Dim settings = MailCalendar_G.My.MySettings.Default
         settings.gmail = True
         settings.omail = False

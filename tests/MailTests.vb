@@ -4,7 +4,7 @@ Imports Xunit
 Public Class MailTests
 
     <Fact>
-    Public Sub Job3_ConnectionTestReportsTheCountOrTheFailure()
+    Public Sub ConnectionTestReportsTheCountOrTheFailure()
         ClearBox(OtherBox)
         PutMail(OtherBox, "a@example.com", "one", "1")
         PutMail(OtherBox, "b@example.com", "two", "2")
@@ -23,7 +23,7 @@ Public Class MailTests
     End Sub
 
     <Fact>
-    Public Sub Job5_RunWithAnotherServerListsEveryMailInOrder()
+    Public Sub RunWithAnotherServerListsEveryMailInOrder()
         ClearBox(OtherBox)
         PutMail(OtherBox, "a@example.com", "first", "body one")
         PutMail(OtherBox, "b@example.com", "会議の予定", "本文です", "iso-2022-jp")
@@ -41,7 +41,7 @@ Public Class MailTests
     End Sub
 
     <Fact>
-    Public Sub Job5_AnEmptyPortOrAWrongPasswordIsReported()
+    Public Sub AnEmptyPortOrAWrongPasswordIsReported()
         Using form As Form1 = OpenForm(New List(Of String))
             UseOther(form, "", False)
             Assert.Equal({"設定が間違っているかもしれません。"}, Answering(AddressOf form.Button1.PerformClick))
@@ -53,7 +53,7 @@ Public Class MailTests
     End Sub
 
     <Fact>
-    Public Sub Job7_DeleteFromTheServerEmptiesTheMailbox()
+    Public Sub DeleteFromTheServerEmptiesTheMailbox()
         ClearBox(OtherBox)
         PutMail(OtherBox, "a@example.com", "one", "1")
         PutMail(OtherBox, "b@example.com", "two", "2")
@@ -69,7 +69,7 @@ Public Class MailTests
     End Sub
 
     <Fact>
-    Public Sub Job7_AFetchThatFailsMidwayDeletesNothing()
+    Public Sub AFetchThatFailsMidwayDeletesNothing()
         ClearBox(OtherBox)
         PutMail(OtherBox, "a@example.com", "one", "1")
         PutMail(OtherBox, "b@example.com", "two", "2")
@@ -91,7 +91,7 @@ Public Class MailTests
     End Sub
 
     <Fact>
-    Public Sub Job14_AFailedDeleteIsReported()
+    Public Sub AFailedDeleteIsReported()
         ClearBox(OtherBox)
         PutMail(OtherBox, "a@example.com", "one", "1")
         Using form As Form1 = OpenForm(New List(Of String))

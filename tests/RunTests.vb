@@ -5,7 +5,7 @@ Imports Xunit
 Public Class RunTests
 
     <Fact>
-    Public Sub Job8_StopDuringARunEndsItAndEnablesStart()
+    Public Sub StopDuringARunEndsItAndEnablesStart()
         ClearBox(GmailBox)
         For Each subject In {"one", "two", "three"}
             PutMail(GmailBox, "a@example.com", subject, subject)
@@ -35,7 +35,7 @@ Public Class RunTests
     End Sub
 
     <Fact>
-    Public Sub Job9_TheRunRepeatsAfterTheChosenNumberOfMinutes()
+    Public Sub TheRunRepeatsAfterTheChosenNumberOfMinutes()
         ClearBox(GmailBox)
         Using form As Form1 = OpenForm(New List(Of String))
             UseGmail(form)
@@ -69,7 +69,7 @@ Public Class RunTests
     End Sub
 
     <Fact>
-    Public Sub Job9_TheRunRepeatsAfterARunThatDeletedTwoMails()
+    Public Sub TheRunRepeatsAfterARunThatDeletedTwoMails()
         ClearBox(OtherBox)
         PutMail(OtherBox, "a@example.com", "one", "1")
         PutMail(OtherBox, "b@example.com", "two", "2")
@@ -98,7 +98,7 @@ Public Class RunTests
     End Sub
 
     <Fact>
-    Public Sub Job10_TheTrayHidesTheWindowAndItsDoubleClickBringsItBack()
+    Public Sub TheTrayHidesTheWindowAndItsDoubleClickBringsItBack()
         ClearBox(GmailBox)
         Using form As Form1 = OpenForm(New List(Of String))
             UseGmail(form)
