@@ -25,7 +25,7 @@ Public Class Form1
     Dim gcm As String = ""
     Dim gcp As String = ""
     Dim ssl As String = ""
-    Dim ssl2 As Boolean = False
+    Dim useSsl As Boolean = False
 
     Dim resp As String = ""
     Dim fadr As String = ""
@@ -37,20 +37,20 @@ Public Class Form1
     Dim sstop As Integer = 0
 
     ''' <summary>
-    ''' fivec is 1 when idle and 0 while a run is in progress; start() does nothing at 0, which is
-    ''' how a Timer3 tick during a run is skipped.
+    ''' idle is 1 when no run is going and 0 while one is in progress; start() does nothing at 0,
+    ''' which is how a Timer3 tick during a run is skipped.
     ''' </summary>
-    Private fivec As Integer
+    Private idle As Integer
     ''' <summary>
     ''' Message count from the last omail() STAT; mail_dele() sends that many deletes.
     ''' </summary>
-    Private listg As Integer
+    Private mailCount As Integer
     Private m_count As Integer = 0
-    Private i1 As Integer = 0
+    Private minuteCount As Integer = 0
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Lets the first start() run.
-        fivec = 1
+        idle = 1
 
         Me.kensakumuji_TextBox.Enabled = False
 
@@ -98,7 +98,7 @@ Public Class Form1
     End Sub
 
     Private Sub start()
-        If fivec = 0 Then
+        If idle = 0 Then
             Exit Sub
         End If
 
@@ -121,14 +121,14 @@ Public Class Form1
 
         If Me.RadioButton1.Checked = True Then
 
-            fivec = 0
+            idle = 0
 
             gmail()
             gcalender()
 
         Else
 
-            fivec = 0
+            idle = 0
 
             omail()
             ' gcalender only starts a timer and returns, so the deletion below begins before the
@@ -142,7 +142,7 @@ Public Class Form1
                     Exit Sub
                 End If
 
-                ' Depends on listg set by omail() in this same run.
+                ' Depends on mailCount set by omail() in this same run.
                 mail_dele()
             End If
 
@@ -197,7 +197,7 @@ Public Class Form1
             Me.jyushin_Label.Text = y & "件のメールを受信完了"
 
         Catch ex As System.Exception
-            fivec = 1
+            idle = 1
             Me.Timer3.Enabled = False
 
             MsgBox("設定が間違っているかもしれません。", , "メール受信NG")
@@ -227,28 +227,28 @@ Public Class Form1
 
         If Me.ssl_CheckBox.Checked = True Then
             Me.ssl = "SSL"
-            Me.ssl2 = True
+            Me.useSsl = True
         Else
             Me.ssl = ""
-            Me.ssl2 = False
+            Me.useSsl = False
         End If
 
         Dim nm As NonMailNet.NonMailClass = New NonMailNet.NonMailClass
         Dim i As Integer
         Try
 
-            resp = nm.PopRecv(server, port, gmu, gmp, "STAT", False, ssl2, ssl)
+            resp = nm.PopRecv(server, port, gmu, gmp, "STAT", False, useSsl, ssl)
             ' Parsed as in gmail(); kept at class level for mail_dele().
-            listg = CInt(Split(resp & "  ")(1))
+            mailCount = CInt(Split(resp & "  ")(1))
             Wait(2)
 
-            For i = 1 To listg
+            For i = 1 To mailCount
                 If sstop = 1 Then
                     Exit Sub
                 End If
                 Me.jyushin_Label.Text = ""
 
-                resp = nm.PopRecv(server, port, gmu, gmp, "RETR " & i, False, ssl2, ssl)
+                resp = nm.PopRecv(server, port, gmu, gmp, "RETR " & i, False, useSsl, ssl)
                 nm.PopData(resp, fadr, tadr, subj, body, fils, pths)
 
                 ListBox1.Items.Add(subj)
@@ -266,11 +266,11 @@ Public Class Form1
 
             Next
 
-            Me.jyushin_Label.Text = listg & "件のメールを受信完了"
+            Me.jyushin_Label.Text = mailCount & "件のメールを受信完了"
 
 
         Catch ex As System.Exception
-            fivec = 1
+            idle = 1
             ' Ends the run in start(), so a failed fetch registers and deletes nothing.
             sstop = 1
             Me.Timer3.Enabled = False
@@ -321,17 +321,17 @@ Public Class Form1
 
             If Me.ssl_CheckBox.Checked = True Then
                 Me.ssl = "SSL"
-                Me.ssl2 = True
+                Me.useSsl = True
             Else
                 Me.ssl = ""
-                Me.ssl2 = False
+                Me.useSsl = False
             End If
 
             Dim nm As NonMailNet.NonMailClass = New NonMailNet.NonMailClass
 
             Try
 
-                resp = nm.PopRecv(server, port, gmu, gmp, "STAT", False, ssl2, ssl)
+                resp = nm.PopRecv(server, port, gmu, gmp, "STAT", False, useSsl, ssl)
                 Dim y As Integer = CInt(Split(resp & "  ")(1))
 
                 MessageBox.Show("メール受信は成功しました。メールは" & y & "件あります。")
@@ -587,7 +587,7 @@ Public Class Form1
 
     ''' <summary>
     ''' Uses Timer2 over the filtered ListBox4/5/6 when filtering is on, else Timer1 over
-    ''' ListBox1/2/3. With an empty list fivec is reset here, since no tick will do it.
+    ''' ListBox1/2/3. With an empty list idle is set back to 1 here, since no tick will do it.
     ''' </summary>
     Private Sub gcalender()
 
@@ -599,16 +599,16 @@ Public Class Form1
         ' Each run posts from its first mail, also after a run that an error or Stop ended midway.
         m_count = 0
 
-        Dim ftxt1 As Integer
-        Dim ftxt4 As Integer
+        Dim allCount As Integer
+        Dim matchCount As Integer
 
-        ftxt1 = Me.ListBox1.Items.Count      '総数
-        ftxt4 = Me.ListBox4.Items.Count      '総数
+        allCount = Me.ListBox1.Items.Count      '総数
+        matchCount = Me.ListBox4.Items.Count      '総数
 
         If Me.mojiken_CheckBox.Checked = True Then
-            If ftxt4 = 0 Then
+            If matchCount = 0 Then
                 Me.jyushin_Label.Text = "カレンダーに登録するメールはありませんでした。"
-                fivec = 1
+                idle = 1
 
                 Wait(3)
                 Me.jyushin_Label.Text = ""
@@ -628,9 +628,9 @@ Public Class Form1
                 Exit Sub
             End If
         Else
-            If ftxt1 = 0 Then
+            If allCount = 0 Then
                 Me.jyushin_Label.Text = "カレンダーに登録するメールはありませんでした。"
-                fivec = 1
+                idle = 1
 
                 Wait(3)
                 Me.jyushin_Label.Text = ""
@@ -742,7 +742,7 @@ Public Class Form1
 
                 ' The next Timer3 run may start. With deletion on, mail_dele() has ended by now, or
                 ' for a single mail has already sent its delete.
-                fivec = 1
+                idle = 1
 
             End If
 
@@ -759,7 +759,7 @@ Public Class Form1
             Me.WindowState = FormWindowState.Normal
             Me.ShowInTaskbar = True
 
-            fivec = 1
+            idle = 1
             sstop = 1
 
         End Try
@@ -848,7 +848,7 @@ Public Class Form1
                 m_all = 0
                 m_count = 0
 
-                fivec = 1
+                idle = 1
 
             End If
 
@@ -863,19 +863,19 @@ Public Class Form1
             Me.WindowState = FormWindowState.Normal
             Me.ShowInTaskbar = True
 
-            fivec = 1
+            idle = 1
             sstop = 1
 
         End Try
     End Sub
 
     ''' <summary>
-    ''' Sends "DELE 1" listg times, each through its own PopRecv call.
+    ''' Sends "DELE 1" mailCount times, each through its own PopRecv call.
     ''' </summary>
     Private Sub mail_dele()
         Try
 
-            fivec = 0
+            idle = 0
 
 
             gmu = gmu_TextBox.Text
@@ -885,18 +885,18 @@ Public Class Form1
 
             If Me.ssl_CheckBox.Checked = True Then
                 Me.ssl = "SSL"
-                Me.ssl2 = True
+                Me.useSsl = True
             Else
                 Me.ssl = ""
-                Me.ssl2 = False
+                Me.useSsl = False
             End If
 
             Dim nm As NonMailNet.NonMailClass = New NonMailNet.NonMailClass
             Dim i As Integer
-            For i = 1 To listg
+            For i = 1 To mailCount
                 Me.jyushin_Label.Text = ""
 
-                resp = nm.PopRecv(server, port, gmu, gmp, "DELE 1", False, ssl2, ssl)
+                resp = nm.PopRecv(server, port, gmu, gmp, "DELE 1", False, useSsl, ssl)
                 Wait(0.5)
                 Me.jyushin_Label.Text = i & "件目削除中"
 
@@ -907,11 +907,11 @@ Public Class Form1
                 End If
             Next
 
-            ' After the loop i is listg + 1, so i - 1 is the number of deletes sent.
+            ' After the loop i is mailCount + 1, so i - 1 is the number of deletes sent.
             Me.jyushin_Label.Text = i - 1 & "件の削除完了"
-            ' While a calendar timer still posts, its last tick sets fivec to 1 instead.
+            ' While a calendar timer still posts, its last tick sets idle to 1 instead.
             If Me.Timer1.Enabled = False And Me.Timer2.Enabled = False Then
-                fivec = 1
+                idle = 1
             End If
 
             Wait(3)
@@ -922,7 +922,7 @@ Public Class Form1
             Me.Timer2.Enabled = False
             Me.Timer3.Enabled = False
 
-            fivec = 1
+            idle = 1
             Me.jyushin_Label.Text = "メール削除中にエラーが発生しました"
             Me.Button1.Enabled = True
 
@@ -938,7 +938,7 @@ Public Class Form1
 
         ' Loops and ticks test sstop between steps; mails already posted or deleted stay so.
         sstop = 1
-        fivec = 1
+        idle = 1
         Me.Timer1.Enabled = False
         Me.Timer2.Enabled = False
         Me.Timer3.Enabled = False
@@ -950,12 +950,12 @@ Public Class Form1
         ' Counts 60 s ticks. With NumericUpDown1 at its minimum of 5, start() runs every 5
         ' minutes; if a run is still going, that call returns and counting starts over. A setting
         ' lowered below the count reached runs start() at the next tick.
-        i1 = i1 + 1
+        minuteCount = minuteCount + 1
         Me.Text = ""
 
-        If i1 >= Me.NumericUpDown1.Value Then
+        If minuteCount >= Me.NumericUpDown1.Value Then
 
-            i1 = 0
+            minuteCount = 0
 
             start()
 
