@@ -694,7 +694,7 @@ Public Class Form1
                 Dim [when] As New Google.GData.Extensions.When(dt, dt.AddHours(1))
                 entry.Times.Add([when])
                 Dim postUri As New System.Uri("https://www.google.com/calendar/feeds/default/private/full")
-                Dim insertedEntry As Google.GData.Client.AtomEntry = service.Insert(postUri, entry)
+                service.Insert(postUri, entry)
 
             Else
                 ' 登録時刻のエラー処理
@@ -711,7 +711,7 @@ Public Class Form1
                 Dim [when] As New Google.GData.Extensions.When(DateTime.Now, DateTime.Now.AddHours(1))
                 entry.Times.Add([when])
                 Dim postUri As New System.Uri("https://www.google.com/calendar/feeds/default/private/full")
-                Dim insertedEntry As Google.GData.Client.AtomEntry = service.Insert(postUri, entry)
+                service.Insert(postUri, entry)
 
             End If
 
@@ -805,7 +805,7 @@ Public Class Form1
                 Dim [when] As New Google.GData.Extensions.When(dt, dt.AddHours(1))
                 entry.Times.Add([when])
                 Dim postUri As New System.Uri("https://www.google.com/calendar/feeds/default/private/full")
-                Dim insertedEntry As Google.GData.Client.AtomEntry = service.Insert(postUri, entry)
+                service.Insert(postUri, entry)
 
             Else
                 ' 登録時刻のエラー処理
@@ -820,7 +820,7 @@ Public Class Form1
                 Dim [when] As New Google.GData.Extensions.When(DateTime.Now, DateTime.Now.AddHours(1))
                 entry.Times.Add([when])
                 Dim postUri As New System.Uri("https://www.google.com/calendar/feeds/default/private/full")
-                Dim insertedEntry As Google.GData.Client.AtomEntry = service.Insert(postUri, entry)
+                service.Insert(postUri, entry)
 
             End If
 
